@@ -203,6 +203,9 @@ Public Class Zensoku
                     ' returns Nothing the existing text cell stays.
                     If CreateComboBoxCellA(ii) IsNot Nothing Then
                         Me.DataGridView1.Rows(ii).Cells(mm) = CreateComboBoxCellA(ii)
+                        ' Mono's indexer inserts the new cell rather than replacing, so the old one,
+                        ' moved to mm + 1, is removed. Windows replaces it, and the count stays.
+                        If Me.DataGridView1.Rows(ii).Cells.Count > Me.DataGridView1.Columns.Count Then Me.DataGridView1.Rows(ii).Cells.RemoveAt(mm + 1)
                     End If
 
                     ' A count of 0 means no entry for that row and date, and the cell is shown
@@ -823,7 +826,9 @@ Public Class Zensoku
         If e.RowIndex = dgv.NewRowIndex Then
             Return
         End If
-        If dgv.IsCurrentCellDirty = False Then
+        ' Mono never sets IsCurrentCellDirty while a cell is typed into, so a cell in edit mode is
+        ' checked as well.
+        If dgv.IsCurrentCellDirty = False And dgv.IsCurrentCellInEditMode = False Then
             Return
         End If
         'ピークフローの場合は数字の判定を行う
