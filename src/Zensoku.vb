@@ -473,27 +473,27 @@ Public Class Zensoku
                                      Me.DataGridView1.Rows(12).Cells(6).Value)
 
             ' The workbook is left open and Excel shown, so the chart stays on screen after the
-            ' references are released.
-            If Not xlBook Is Nothing Then Marshal.ReleaseComObject(xlBook)
-            If Not xlBooks Is Nothing Then Marshal.ReleaseComObject(xlBooks)
+            ' COM references are released.
+            If Not xlBook Is Nothing AndAlso Marshal.IsComObject(xlBook) Then Marshal.ReleaseComObject(xlBook)
+            If Not xlBooks Is Nothing AndAlso Marshal.IsComObject(xlBooks) Then Marshal.ReleaseComObject(xlBooks)
             xlApp.Visible = True
 
-            If Not xlApp Is Nothing Then Marshal.ReleaseComObject(xlApp)
+            If Not xlApp Is Nothing AndAlso Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK)
             If Not xlBook Is Nothing Then
                 xlBook.Close(False)
                 ' Excel ブックの解放
-                Marshal.ReleaseComObject(xlBook)
+                If Marshal.IsComObject(xlBook) Then Marshal.ReleaseComObject(xlBook)
                 xlBook = Nothing
             End If
 
             If Not xlBooks Is Nothing Then
-                Marshal.ReleaseComObject(xlBooks)
+                If Marshal.IsComObject(xlBooks) Then Marshal.ReleaseComObject(xlBooks)
                 xlBooks = Nothing
             End If
 
-            Marshal.ReleaseComObject(xlApp)
+            If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
             xlApp = Nothing
 
         End Try
@@ -603,10 +603,9 @@ Public Class Zensoku
             Exit Sub
         End Try
 
-        ' Excel is created through COM by class id here, unlike the New Excel.Application used for
-        ' the week chart.
-        Dim networkType As Type = Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
-        xlApp = CType(Activator.CreateInstance(networkType), Microsoft.Office.Interop.Excel.Application)
+        ' Excel is created by its ProgId here, unlike the New Excel.Application used for the week
+        ' chart.
+        xlApp = CreateObject("Excel.Application")
         xlBooks = xlApp.Workbooks
         ' The workbook path comes from the current directory, which may differ from the
         ' executable's folder.
@@ -723,12 +722,12 @@ Public Class Zensoku
                                       arrList3.Item(29),
                                       arrList3.Item(30))
 
-            ' On success the references are released but the workbook stays open and Excel is made
-            ' visible, so the chart stays on screen for the user.
-            If Not xlBook Is Nothing Then Marshal.ReleaseComObject(xlBook)
-            If Not xlBooks Is Nothing Then Marshal.ReleaseComObject(xlBooks)
+            ' On success the COM references are released but the workbook stays open and Excel is
+            ' made visible, so the chart stays on screen for the user.
+            If Not xlBook Is Nothing AndAlso Marshal.IsComObject(xlBook) Then Marshal.ReleaseComObject(xlBook)
+            If Not xlBooks Is Nothing AndAlso Marshal.IsComObject(xlBooks) Then Marshal.ReleaseComObject(xlBooks)
             xlApp.Visible = True
-            If Not xlApp Is Nothing Then Marshal.ReleaseComObject(xlApp)
+            If Not xlApp Is Nothing AndAlso Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK)
             If Not xlBook Is Nothing Then
@@ -736,17 +735,17 @@ Public Class Zensoku
                 ' released.
                 xlBook.Close(False)
                 ' Excel ブックの解放
-                Marshal.ReleaseComObject(xlBook)
+                If Marshal.IsComObject(xlBook) Then Marshal.ReleaseComObject(xlBook)
 
                 xlBook = Nothing
             End If
 
             If Not xlBooks Is Nothing Then
                 ' Excel ブック群の解放
-                Marshal.ReleaseComObject(xlBooks)
+                If Marshal.IsComObject(xlBooks) Then Marshal.ReleaseComObject(xlBooks)
                 xlBooks = Nothing
             End If
-            Marshal.ReleaseComObject(xlApp)
+            If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
             xlApp = Nothing
 
         End Try
