@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports Mono.Data.Sqlite
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -14,22 +15,31 @@ Module Helpers
         Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
         File.WriteAllText("エクセルグラフ出力.xls", "")
-        Dim sql As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SAMPLE.sql"))
+        Sqlite(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SAMPLE.sql")))
         For Each row As Object() In rows
-            sql &= String.Format("INSERT INTO HIYOU_LIST VALUES ('{0:yyyy\/MM\/dd}', {1}, NULL, '{2}');", row)
+            Sqlite("INSERT INTO HIYOU_LIST VALUES (?, ?, NULL, ?)", DayText(row(0)), row(1), row(2))
         Next
-        Sqlite(sql)
     End Sub
 
-    ''' <summary>Runs SQL on the database in the current folder, and returns what sqlite3 prints.</summary>
-    Function Sqlite(ByVal sql As String) As String
-        Dim start As New ProcessStartInfo("sqlite3", "SAMPLE.MDB") With {
-            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
-        Using process As Process = Process.Start(start)
-            process.StandardInput.Write(sql)
-            process.StandardInput.Close()
-            Sqlite = process.StandardOutput.ReadToEnd()
-            process.WaitForExit()
+    ''' <summary>
+    ''' Runs SQL with its ? values on the database in the current folder, and returns the rows, each
+    ''' as its columns joined by |.
+    ''' </summary>
+    Function Sqlite(ByVal sql As String, ParamArray values As Object()) As String()
+        Using connection As New SqliteConnection("Data Source=SAMPLE.MDB")
+            connection.Open()
+            Dim command As SqliteCommand = connection.CreateCommand()
+            command.CommandText = sql
+            For Each value As Object In values
+                command.Parameters.Add(New SqliteParameter With {.Value = value})
+            Next
+            Dim rows As New List(Of String)
+            Using reader As SqliteDataReader = command.ExecuteReader()
+                While reader.Read()
+                    rows.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(column) reader(column))))
+                End While
+            End Using
+            Return rows.ToArray()
         End Using
     End Function
 

@@ -7,7 +7,7 @@ Public Class ZensokuTests
                     Concat({New Object() {Today, 11, "120"}, New Object() {Today.AddDays(6), 14, "高尾山"}, New Object() {Today.AddDays(3), 20, "晴れ"}}).ToArray())
         Using form As Zensoku = ShowZensoku()
             Dim grid As DataGridView = form.DataGridView1
-            Assert.Equal(Sqlite("SELECT RETU_MEI FROM RETU_HIN ORDER BY SORT_NO;").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries),
+            Assert.Equal(Sqlite("SELECT RETU_MEI FROM RETU_HIN ORDER BY SORT_NO"),
                          grid.Rows.Cast(Of DataGridViewRow).Select(Function(row) CStr(row.HeaderCell.Value)))
             Assert.Equal(Enumerable.Range(0, 7).Select(Function(day) DayText(Today.AddDays(day))),
                          grid.Columns.Cast(Of DataGridViewColumn).Take(7).Select(Function(column) column.HeaderText))
@@ -51,8 +51,8 @@ Public Class ZensokuTests
             form.DataGridView1(2, 10).Value = "130"
             form.DataGridView1(0, 13).Value = ""
             Assert.Equal({"データベースに最新の情報を更新しました"}, Messages(AddressOf form.Button1.PerformClick))
-            Assert.Equal("140|138", Sqlite("SELECT count(*), sum(ATAI = '') FROM HIYOU_LIST;").Trim())
-            Assert.Equal("''", Sqlite("SELECT quote(ATAI) FROM HIYOU_LIST WHERE LIST_ID = 14 AND TIME_DAT = '" & DayText(Today) & "';").Trim())
+            Assert.Equal({"140|138"}, Sqlite("SELECT count(*), sum(ATAI = '') FROM HIYOU_LIST"))
+            Assert.Equal({"''"}, Sqlite("SELECT quote(ATAI) FROM HIYOU_LIST WHERE LIST_ID = 14 AND TIME_DAT = ?", DayText(Today)))
             form.ReloadGridData()
             Assert.Equal({"", "○", "", "", "", "", ""}, RowValues(form, 0))
             Assert.Equal({"", "", "130", "", "", "", ""}, RowValues(form, 10))
