@@ -64,7 +64,7 @@ Public Class Zensoku
             Me.DataGridView1.Columns.Item(0).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Dim i As Integer
             For i = 1 To 7
-                tempDate = tempDate.AddDays(i)
+                tempDate = tempDate.AddDays(1)
                 Me.DataGridView1.Columns.Item(i).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Next
         Catch ex As Exception
@@ -89,7 +89,7 @@ Public Class Zensoku
             Me.DataGridView1.Columns.Item(0).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Dim i As Integer
             For i = 1 To 7
-                tempDate = tempDate.AddDays(i)
+                tempDate = tempDate.AddDays(1)
                 Me.DataGridView1.Columns.Item(i).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Next
         Catch ex As Exception
@@ -310,7 +310,7 @@ Public Class Zensoku
             Dim i As Integer
 
             For i = 1 To 7
-                tempDate = tempDate.AddDays(i)
+                tempDate = tempDate.AddDays(1)
                 Me.DataGridView1.Columns.Item(i).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Next
         Catch ex As Exception
@@ -336,7 +336,7 @@ Public Class Zensoku
             Dim i As Integer
 
             For i = 1 To 7
-                tempDate = tempDate.AddDays(i)
+                tempDate = tempDate.AddDays(1)
                 Me.DataGridView1.Columns.Item(i).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Next
         Catch ex As Exception
@@ -761,7 +761,7 @@ Public Class Zensoku
             Dim i As Integer
 
             For i = 1 To 7
-                tempDate = tempDate.AddDays(i)
+                tempDate = tempDate.AddDays(1)
                 Me.DataGridView1.Columns.Item(i).HeaderText = tempDate.Year & "/" & tempDate.Month.ToString.PadLeft(2, "0") & "/" & tempDate.Day.ToString.PadLeft(2, "0")
             Next
         Catch ex As Exception
