@@ -493,6 +493,7 @@ Public Class Zensoku
                 xlBooks = Nothing
             End If
 
+            xlApp.Quit()
             If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
             xlApp = Nothing
 
@@ -745,6 +746,7 @@ Public Class Zensoku
                 If Marshal.IsComObject(xlBooks) Then Marshal.ReleaseComObject(xlBooks)
                 xlBooks = Nothing
             End If
+            xlApp.Quit()
             If Marshal.IsComObject(xlApp) Then Marshal.ReleaseComObject(xlApp)
             xlApp = Nothing
 

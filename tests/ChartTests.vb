@@ -1,8 +1,8 @@
 Public Class ChartTests
 
-    ''' <summary>Clicks the chart button with the given option checked, and returns the macro lines that Excel's stand-in wrote.</summary>
-    Private Function Macros(ByVal form As Zensoku, ByVal span As RadioButton) As String()
-        Dim output As New StringWriter, standard As TextWriter = Console.Out, messages As List(Of String)
+    ''' <summary>Clicks the chart button with the given option checked, and returns the message box texts and the lines that Excel's stand-in wrote.</summary>
+    Private Function Chart(ByVal form As Zensoku, ByVal span As RadioButton, ByRef messages As List(Of String)) As String()
+        Dim output As New StringWriter, standard As TextWriter = Console.Out
         span.PerformClick()
         Console.SetOut(output)
         Try
@@ -10,8 +10,15 @@ Public Class ChartTests
         Finally
             Console.SetOut(standard)
         End Try
-        Assert.Empty(messages)
         Return output.ToString().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(line) line.TrimEnd()).ToArray()
+    End Function
+
+    ''' <summary>Draws the chart with no message, and returns the macro lines.</summary>
+    Private Function Macros(ByVal form As Zensoku, ByVal span As RadioButton) As String()
+        Dim messages As List(Of String) = Nothing
+        Dim lines As String() = Chart(form, span, messages)
+        Assert.Empty(messages)
+        Return lines
     End Function
 
     <Fact>
@@ -53,8 +60,8 @@ Public Class ChartTests
         Using form As Zensoku = ShowZensoku()
             For Each span As RadioButton In {form.Shukei_nikkei, form.Shukei_tukikei}
                 File.Delete("エクセルグラフ出力.xls")
-                span.PerformClick()
-                Dim messages As List(Of String) = Helpers.Messages(AddressOf form.Button2.PerformClick)
+                Dim messages As List(Of String) = Nothing
+                Assert.Equal({"Quit"}, Chart(form, span, messages))
                 Assert.Contains("エクセルグラフ出力.xls", Assert.Single(messages))
                 Assert.True(form.Enabled)
                 File.WriteAllText("エクセルグラフ出力.xls", "")

@@ -1,5 +1,6 @@
 ' Stand-in for Excel, a host program that is not to be had here. It opens no workbook and draws
-' no chart: Run writes the macro and the values that it was given to standard output.
+' no chart: Run writes the macro and the values that it was given to standard output, and Quit
+' writes Quit.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -14,6 +15,10 @@ Namespace Microsoft.Office.Interop.Excel
             Console.WriteLine(Macro & "(" & String.Join(", ", Args) & ")")
             Return Nothing
         End Function
+
+        Public Sub Quit()
+            Console.WriteLine("Quit")
+        End Sub
     End Class
 
     Public Class Workbooks
