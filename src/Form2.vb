@@ -80,6 +80,8 @@ Public Class Form2
             If objDataReader IsNot Nothing Then
                 objDataReader.Close()
             End If
+        Finally
+            objConnection.Close()
         End Try
         ' Runs after success or any caught failure, so the form is not left disabled.
         Call Control_Disable_Set(True)

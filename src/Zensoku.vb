@@ -247,6 +247,8 @@ Public Class Zensoku
                 dataReader1.Close()
 
             End If
+        Finally
+            connection1.Close()
         End Try
     End Sub
 
@@ -353,12 +355,12 @@ Public Class Zensoku
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Control_Disable_Set(False)
         Dim tempDate As Date
+        Dim connection As New OleDbConnection
 
         Try
             ' The parse only checks the pickers. The dates actually saved come from the column
             ' headers below.
             tempDate = Date.Parse(nendo.Text & "/" & tukido.Text & "/" & hiduke.Text)
-            Dim connection As New OleDbConnection
             Dim sqlc As New OleDbCommand
 
             connection.ConnectionString = _
@@ -406,6 +408,8 @@ Public Class Zensoku
         Catch ex As Exception
             MessageBox.Show(ex.Message, "通知")
             MessageBox.Show("データの登録に失敗しました。", "通知")
+        Finally
+            connection.Close()
         End Try
         Control_Disable_Set(True)
     End Sub
@@ -515,11 +519,11 @@ Public Class Zensoku
         Dim resultString As String
         Dim networkOnline As String
         Dim ExcelPath As String
+        Dim connection1 As New OleDbConnection
         Try
             Dim data1 As Date
             data1 = Date.Parse(nendo.Text & "/" & tukido.Text & "/" & hiduke.Text)
             Dim sqlc1 As New OleDbCommand
-            Dim connection1 As New OleDbConnection
 
             connection1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=..\Release\SAMPLE.MDB;"
             connection1.Open()
@@ -602,6 +606,8 @@ Public Class Zensoku
                 dataReader1.Close()
             End If
             Exit Sub
+        Finally
+            connection1.Close()
         End Try
 
         ' Excel is created by its ProgId here, unlike the New Excel.Application used for the week

@@ -51,6 +51,7 @@ Public Class ChartTests
                           "'エクセルグラフ出力.xls'!MakeMonthGraph2_H(" & days(16, midday) & ")",
                           "'エクセルグラフ出力.xls'!MakeMonthGraph1_N(" & days(1, night) & ")",
                           "'エクセルグラフ出力.xls'!MakeMonthGraph2_N(" & days(16, night) & ")"}, Macros(form, form.Shukei_tukikei))
+            Assert.Equal(0, OpenHandles())
         End Using
     End Sub
 

@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports Mono.Data.Sqlite
+Imports Mono.Unix
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -28,19 +29,26 @@ Module Helpers
     Function Sqlite(ByVal sql As String, ParamArray values As Object()) As String()
         Using connection As New SqliteConnection("Data Source=SAMPLE.MDB")
             connection.Open()
-            Dim command As SqliteCommand = connection.CreateCommand()
-            command.CommandText = sql
-            For Each value As Object In values
-                command.Parameters.Add(New SqliteParameter With {.Value = value})
-            Next
-            Dim rows As New List(Of String)
-            Using reader As SqliteDataReader = command.ExecuteReader()
-                While reader.Read()
-                    rows.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(column) reader(column))))
-                End While
+            Using command As SqliteCommand = connection.CreateCommand()
+                command.CommandText = sql
+                For Each value As Object In values
+                    command.Parameters.Add(New SqliteParameter With {.Value = value})
+                Next
+                Dim rows As New List(Of String)
+                Using reader As SqliteDataReader = command.ExecuteReader()
+                    While reader.Read()
+                        rows.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(column) reader(column))))
+                    End While
+                End Using
+                Return rows.ToArray()
             End Using
-            Return rows.ToArray()
         End Using
+    End Function
+
+    ''' <summary>How many files this process holds open on the database in the current folder.</summary>
+    Function OpenHandles() As Integer
+        Dim database As String = Path.GetFullPath("SAMPLE.MDB")
+        Return Directory.GetFiles("/proc/self/fd").Count(Function(fd) UnixPath.TryReadLink(fd) = database)
     End Function
 
     ''' <summary>

@@ -40,6 +40,7 @@ Public Class ZensokuTests
             weekFrom(#1/30/2024#, {"", "a", "", "", "", "", "e"})
             Assert.Empty(Messages(AddressOf form.Button3.PerformClick))
             weekFrom(#1/29/2024#, {"d", "", "a", "", "", "", ""})
+            Assert.Equal(0, OpenHandles())
         End Using
     End Sub
 
@@ -51,6 +52,7 @@ Public Class ZensokuTests
             form.DataGridView1(2, 10).Value = "130"
             form.DataGridView1(0, 13).Value = ""
             Assert.Equal({"データベースに最新の情報を更新しました"}, Messages(AddressOf form.Button1.PerformClick))
+            Assert.Equal(0, OpenHandles())
             Assert.Equal({"140|138"}, Sqlite("SELECT count(*), sum(ATAI = '') FROM HIYOU_LIST"))
             Assert.Equal({"''"}, Sqlite("SELECT quote(ATAI) FROM HIYOU_LIST WHERE LIST_ID = 14 AND TIME_DAT = ?", DayText(Today)))
             form.ReloadGridData()

@@ -37,11 +37,14 @@ Namespace System.Data.OleDb
         Friend Connection As OleDbConnection
 
         Public Function ExecuteScalar() As Object
-            Return ToSqlite().ExecuteScalar()
+            Using command As SqliteCommand = ToSqlite()
+                Return command.ExecuteScalar()
+            End Using
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(ToSqlite().ExecuteReader())
+            Dim command As SqliteCommand = ToSqlite()
+            Return New OleDbDataReader(command, command.ExecuteReader())
         End Function
 
         ' Jet's #m/d/yyyy# and #yyyy/m/d# literals become the text yyyy/MM/dd in which dates are
@@ -75,9 +78,11 @@ Namespace System.Data.OleDb
     End Class
 
     Public Class OleDbDataReader
+        Private ReadOnly command As SqliteCommand
         Private ReadOnly reader As SqliteDataReader
 
-        Friend Sub New(ByVal reader As SqliteDataReader)
+        Friend Sub New(ByVal command As SqliteCommand, ByVal reader As SqliteDataReader)
+            Me.command = command
             Me.reader = reader
         End Sub
 
@@ -93,6 +98,7 @@ Namespace System.Data.OleDb
 
         Public Sub Close()
             reader.Close()
+            command.Dispose()
         End Sub
     End Class
 End Namespace
