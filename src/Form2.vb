@@ -18,7 +18,7 @@ Public Class Form2
 
         Dim fname As String = Me.TextBox1.Text
 
-        Dim sqlend As String = "select count(HIYOU_LIST.ATAI) from HIYOU_LIST,RETU_HIN where RETU_HIN.RETU_MEI like '登った山%'  AND HIYOU_LIST.LIST_ID = RETU_HIN.RETU_ID AND HIYOU_LIST.ATAI like ? and not (HIYOU_LIST.ATAI is null or HIYOU_LIST.ATAI = '')"
+        Dim sqlCount As String = "select count(HIYOU_LIST.ATAI) from HIYOU_LIST,RETU_HIN where RETU_HIN.RETU_MEI like '登った山%'  AND HIYOU_LIST.LIST_ID = RETU_HIN.RETU_ID AND HIYOU_LIST.ATAI like ? and not (HIYOU_LIST.ATAI is null or HIYOU_LIST.ATAI = '')"
         ' The date is returned as text so Date.Parse can read it back on a jump.
         Dim sql As String = "select FORMAT(HIYOU_LIST.TIME_DAT,'YYYY/MM/DD') as TIME_DAT,HIYOU_LIST.ATAI as ATAI from HIYOU_LIST,RETU_HIN where RETU_HIN.RETU_MEI like '登った山%'  AND HIYOU_LIST.LIST_ID = RETU_HIN.RETU_ID AND HIYOU_LIST.ATAI like ? and not (HIYOU_LIST.ATAI is null or HIYOU_LIST.ATAI = '') order by HIYOU_LIST.TIME_DAT ,HIYOU_LIST.ATAI"
 
@@ -39,7 +39,7 @@ Public Class Form2
             Dim hitsu_cnt As Object
 
             'SQLの作成と発行
-            objCommand.CommandText = sqlend
+            objCommand.CommandText = sqlCount
             hitsu_cnt = objCommand.ExecuteScalar()
 
             objCommand.CommandText = sql

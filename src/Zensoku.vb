@@ -258,32 +258,32 @@ Public Class Zensoku
     ''' every other row gets Nothing and keeps its text cell. A stored value that is not one of
     ''' these items makes the DataGridView raise DataError when the cell is painted.
     ''' </summary>
-    Public Function CreateComboBoxCellA(ByVal type As Integer) As DataGridViewComboBoxCell
+    Public Function CreateComboBoxCellA(ByVal rowIndex As Integer) As DataGridViewComboBoxCell
         Dim cell1 As New DataGridViewComboBoxCell
 
-        If type = 0 Then
+        If rowIndex = 0 Then
             cell1.Items.Add("◎")
             cell1.Items.Add("○")
             cell1.Items.Add("●")
-        ElseIf type = 4 Then
+        ElseIf rowIndex = 4 Then
             cell1.Items.Add("あり")
             cell1.Items.Add("なし")
-        ElseIf type = 5 Then
+        ElseIf rowIndex = 5 Then
             cell1.Items.Add("あり")
             cell1.Items.Add("なし")
-        ElseIf type = 6 Then
+        ElseIf rowIndex = 6 Then
             cell1.Items.Add("あり(強)")
             cell1.Items.Add("あり(弱)")
             cell1.Items.Add("なし")
-        ElseIf type = 7 Then
+        ElseIf rowIndex = 7 Then
             cell1.Items.Add("あり(○)")
             cell1.Items.Add("あり(×)")
             cell1.Items.Add("なし")
-        ElseIf type = 8 Then
+        ElseIf rowIndex = 8 Then
             cell1.Items.Add("○")
             cell1.Items.Add("△")
             cell1.Items.Add("×")
-        ElseIf type = 9 Then
+        ElseIf rowIndex = 9 Then
             cell1.Items.Add("○")
             cell1.Items.Add("△")
             cell1.Items.Add("×")
@@ -437,13 +437,13 @@ Public Class Zensoku
         Dim xlBooks As Excel.Workbooks = Nothing
         Dim xlApp As Excel.Application = New Excel.Application()
         Dim resultString As String
-        Dim networkOnline As String
+        Dim currentDirectory As String
         Dim ExcelPath As String
         xlBooks = xlApp.Workbooks
-        networkOnline = System.IO.Directory.GetCurrentDirectory()
+        currentDirectory = System.IO.Directory.GetCurrentDirectory()
         Try
 
-            ExcelPath = networkOnline + "\エクセルグラフ出力.xls"
+            ExcelPath = currentDirectory + "\エクセルグラフ出力.xls"
             xlApp.Visible = False
             'Book
             xlBook = xlBooks.Open(ExcelPath)
@@ -517,7 +517,7 @@ Public Class Zensoku
         Dim xlApp As Excel.Application
         Dim dataReader1 As OleDbDataReader
         Dim resultString As String
-        Dim networkOnline As String
+        Dim currentDirectory As String
         Dim ExcelPath As String
         Dim connection1 As New OleDbConnection
         Try
@@ -616,11 +616,11 @@ Public Class Zensoku
         xlBooks = xlApp.Workbooks
         ' The workbook path comes from the current directory, which may differ from the
         ' executable's folder.
-        networkOnline = System.IO.Directory.GetCurrentDirectory()
+        currentDirectory = System.IO.Directory.GetCurrentDirectory()
         xlApp.Visible = False
         Try
 
-            ExcelPath = networkOnline + "\エクセルグラフ出力.xls"
+            ExcelPath = currentDirectory + "\エクセルグラフ出力.xls"
 
             xlBook = xlBooks.Open(ExcelPath)
             Dim BookName As String = xlBook.Name
