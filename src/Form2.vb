@@ -23,7 +23,6 @@ Public Class Form2
         Dim sql As String = "select FORMAT(HIYOU_LIST.TIME_DAT,'YYYY/MM/DD') as TIME_DAT,HIYOU_LIST.ATAI as ATAI from HIYOU_LIST,RETU_HIN where RETU_HIN.RETU_MEI like '登った山%'  AND HIYOU_LIST.LIST_ID = RETU_HIN.RETU_ID AND HIYOU_LIST.ATAI like ? and not (HIYOU_LIST.ATAI is null or HIYOU_LIST.ATAI = '') order by HIYOU_LIST.TIME_DAT ,HIYOU_LIST.ATAI"
 
 
-        objCommand = New OleDbCommand()
         objConnection = New OleDbConnection()
 
         Try

@@ -113,7 +113,7 @@ Public Class Zensoku
             MessageBox.Show("日付の読み込みに失敗しました")
             Exit Sub
         End Try
-        Dim sqlc1 As New OleDbCommand
+        Dim sqlc1 As OleDbCommand
         Dim connection1 As New OleDbConnection
         Dim dataReader1 As OleDbDataReader
         With Me.DataGridView1.Columns.Item(0)
@@ -361,7 +361,7 @@ Public Class Zensoku
             ' The parse only checks the pickers. The dates actually saved come from the column
             ' headers below.
             tempDate = Date.Parse(nendo.Text & "/" & tukido.Text & "/" & hiduke.Text)
-            Dim sqlc As New OleDbCommand
+            Dim sqlc As OleDbCommand
 
             connection.ConnectionString = _
           "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=..\Release\SAMPLE.MDB;"
@@ -389,7 +389,7 @@ Public Class Zensoku
                     ' pile up parameters.
                     sqlc.Parameters.Clear()
                     sqlc.CommandText = sqlText
-                    Dim countMeisaiCnt1 As Object = sqlc.ExecuteScalar
+                    sqlc.ExecuteScalar()
 
                     ' The insert is positional, so it depends on HIYOU_LIST column order: date,
                     ' list id, a column left null, then the value.
@@ -399,7 +399,7 @@ Public Class Zensoku
                     ' Prefixing "" turns an empty cell (Nothing) into an empty string, so blank
                     ' cells are stored as "" rather than NULL.
                     sqlc.Parameters.AddWithValue("?", "" & Me.DataGridView1.Rows(ii).Cells(m).Value)
-                    countMeisaiCnt1 = sqlc.ExecuteScalar
+                    sqlc.ExecuteScalar()
                     m += 1
                 Loop While m <= 6
             Next
@@ -450,7 +450,7 @@ Public Class Zensoku
             Dim BookName As String = xlBook.Name
             ' The book name is quoted so a name with spaces or non-ASCII text still resolves in
             ' the macro reference.
-            resultString = xlApp.Run(("'" + BookName + "'!MakeWeekGraph"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeWeekGraph",
                                      Me.DataGridView1.Columns.Item(0).HeaderText,
                                      Me.DataGridView1.Rows(10).Cells(0).Value,
                                      Me.DataGridView1.Rows(10).Cells(1).Value,
@@ -459,7 +459,7 @@ Public Class Zensoku
                                      Me.DataGridView1.Rows(10).Cells(4).Value,
                                      Me.DataGridView1.Rows(10).Cells(5).Value,
                                      Me.DataGridView1.Rows(10).Cells(6).Value)
-            resultString = xlApp.Run(("'" + BookName + "'!MakeWeekGraph_H"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeWeekGraph_H",
                                      Me.DataGridView1.Rows(11).Cells(0).Value,
                                      Me.DataGridView1.Rows(11).Cells(1).Value,
                                      Me.DataGridView1.Rows(11).Cells(2).Value,
@@ -467,7 +467,7 @@ Public Class Zensoku
                                      Me.DataGridView1.Rows(11).Cells(4).Value,
                                      Me.DataGridView1.Rows(11).Cells(5).Value,
                                      Me.DataGridView1.Rows(11).Cells(6).Value)
-            resultString = xlApp.Run(("'" + BookName + "'!MakeWeekGraph_N"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeWeekGraph_N",
                                      Me.DataGridView1.Rows(12).Cells(0).Value,
                                      Me.DataGridView1.Rows(12).Cells(1).Value,
                                      Me.DataGridView1.Rows(12).Cells(2).Value,
@@ -523,7 +523,7 @@ Public Class Zensoku
         Try
             Dim data1 As Date
             data1 = Date.Parse(nendo.Text & "/" & tukido.Text & "/" & hiduke.Text)
-            Dim sqlc1 As New OleDbCommand
+            Dim sqlc1 As OleDbCommand
 
             connection1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=..\Release\SAMPLE.MDB;"
             connection1.Open()
@@ -558,7 +558,7 @@ Public Class Zensoku
                     If resultString1 Is Nothing Then
                         resultString1 = ""
                     End If
-                    arrList.Add((resultString1))
+                    arrList.Add(resultString1)
                     dataReader1.Close()
                 End If
 
@@ -574,7 +574,7 @@ Public Class Zensoku
                     If resultString2 Is Nothing Then
                         resultString2 = ""
                     End If
-                    arrList2.Add((resultString2))
+                    arrList2.Add(resultString2)
                     dataReader1.Close()
                 End If
 
@@ -590,7 +590,7 @@ Public Class Zensoku
                     If resultString3 Is Nothing Then
                         resultString3 = ""
                     End If
-                    arrList3.Add((resultString3))
+                    arrList3.Add(resultString3)
                     dataReader1.Close()
                 End If
 
@@ -626,7 +626,7 @@ Public Class Zensoku
             Dim BookName As String = xlBook.Name
             ' The 31 values are split 15 and 16 across the two macros of each series. The first
             ' macro also gets the start date.
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph1"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph1",
                                      Me.DataGridView1.Columns.Item(0).HeaderText,
                                      arrList.Item(0),
                                      arrList.Item(1),
@@ -643,7 +643,7 @@ Public Class Zensoku
                                      arrList.Item(12),
                                      arrList.Item(13),
                                      arrList.Item(14))
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph2"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph2",
                                      arrList.Item(15),
                                      arrList.Item(16),
                                      arrList.Item(17),
@@ -661,7 +661,7 @@ Public Class Zensoku
                                      arrList.Item(29),
                                      arrList.Item(30))
 
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph1_H"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph1_H",
                                      arrList2.Item(0),
                                      arrList2.Item(1),
                                      arrList2.Item(2),
@@ -677,7 +677,7 @@ Public Class Zensoku
                                      arrList2.Item(12),
                                      arrList2.Item(13),
                                      arrList2.Item(14))
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph2_H"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph2_H",
                                      arrList2.Item(15),
                                      arrList2.Item(16),
                                      arrList2.Item(17),
@@ -695,7 +695,7 @@ Public Class Zensoku
                                      arrList2.Item(29),
                                      arrList2.Item(30))
 
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph1_N"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph1_N",
                                      arrList3.Item(0),
                                      arrList3.Item(1),
                                      arrList3.Item(2),
@@ -711,7 +711,7 @@ Public Class Zensoku
                                      arrList3.Item(12),
                                      arrList3.Item(13),
                                      arrList3.Item(14))
-            resultString = xlApp.Run(("'" + BookName + "'!MakeMonthGraph2_N"),
+            resultString = xlApp.Run("'" + BookName + "'!MakeMonthGraph2_N",
                                       arrList3.Item(15),
                                       arrList3.Item(16),
                                       arrList3.Item(17),
