@@ -242,8 +242,7 @@ Public Class Zensoku
             MessageBox.Show(ex.Message, "通知")
             MessageBox.Show("データの読み込みに失敗しました。", "通知")
             ' dataReader1 is Nothing when the failure came before the first ExecuteReader.
-            If dataReader1 Is Nothing Then
-            Else
+            If dataReader1 IsNot Nothing Then
                 dataReader1.Close()
 
             End If
@@ -601,8 +600,7 @@ Public Class Zensoku
             MessageBox.Show(ex.Message, "通知")
 
             MessageBox.Show("データの読み込みに失敗しました。", "通知")
-            If dataReader1 Is Nothing Then
-            Else
+            If dataReader1 IsNot Nothing Then
                 dataReader1.Close()
             End If
             Exit Sub
